@@ -91,7 +91,7 @@ Public Class frmMain
         MyScreenCaptureNET1.SendToClipboard = chkClipboard.Checked
     End Sub
 
-    Private Sub MyScreenCaptureNET1_MessageError1(ByVal Message As String, ByVal MessageCode As Namtuk.MyScreenCaptureNET.eErrorCode)
+    Private Sub MyScreenCaptureNET1_MessageError1(ByVal Message As String, ByVal MessageCode As Namtuk.MyScreenCaptureNET.eErrorCode) Handles MyScreenCaptureNET1.MessageError
         'Generate from the component if a message error occur during the use
         MsgBox(Message)
     End Sub
