@@ -15,7 +15,8 @@ Public Class FormTests
         form.Dispose()
     End Sub
 
-    ' Runs the handler while a timer closes each box it opens; gives how many it closed.
+    ' Runs the handler while a timer closes each box it opens, answering an input box with reply;
+    ' gives how many boxes it met.
     Private Function Answered(ByVal act As Action, Optional ByVal reply As String = Nothing) As Integer
         Dim closed As Integer
         Using closer As New Timer With {.Interval = 300}
