@@ -23,7 +23,10 @@ Public Class frmMain
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         'Get the active window capture everytime the timer occur (every 2 seconds)
+        ' The replaced capture is disposed, so captures don't pile up while the timer runs.
+        Dim oldImage As Image = PictureBox1.Image
         PictureBox1.Image = MyScreenCaptureNET1.CaptureActiveWindow()
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Private Sub cmdCaptureFull_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCaptureFull.Click
