@@ -94,7 +94,7 @@ Public Class frmMain
         MyScreenCaptureNET1.SendToClipboard = chkClipboard.Checked
     End Sub
 
-    Private Sub MyScreenCaptureNET1_MessageError1(ByVal Message As String, ByVal MessageCode As Namtuk.MyScreenCaptureNET.eErrorCode) Handles MyScreenCaptureNET1.MessageError
+    Private Sub MyScreenCaptureNET1_MessageError(ByVal Message As String, ByVal MessageCode As Namtuk.MyScreenCaptureNET.eErrorCode) Handles MyScreenCaptureNET1.MessageError
         'Generate from the component if a message error occur during the use
         MsgBox(Message)
     End Sub
